@@ -1,0 +1,9 @@
+Namespace Cylaza.Mediware.CAS.Core
+
+    Public Class HospitalSettingsDto
+        Public Property FtpImagePath As String = ""
+        Public Property FtpUserName As String = ""
+        Public Property FtpPassword As String = ""
+    End Class
+
+End Namespace

@@ -1,0 +1,6 @@
+Namespace Cylaza.Mediware.CAS.Domain
+
+    Public Class DischargeDiagnosisBLL
+    End Class
+
+End Namespace
