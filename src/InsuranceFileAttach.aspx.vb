@@ -181,7 +181,7 @@ Public Class EMR_InsuranceFileAttach
         End If
         sFolder = scannedPath & Request("PT_NO") & "/" + hidFolderName.Value.Trim + "/"
 
-        RunScript("$(#tblFileList_filter).hide();", True)
+        RunScript("$('#tblFileList_filter').hide();", True)
         Dim cf As New ClassDbFunctions
         Try
             If Not IsSinglePathSegment(Request("PT_NO")) Then
@@ -232,7 +232,7 @@ Public Class EMR_InsuranceFileAttach
 
 
                     RunScript("window.parent.$('#CallingPageDiv').dialog('close');", False)
-                    RunScript("$(#btCancel).click();", True)
+                    RunScript("$('#btCancel').click();", True)
                     RunScript("LoadFile();", False)
                 Else
                     If FileUpload1.FileName <> "" Then
