@@ -34,7 +34,7 @@ start() {
     stop
     database
     # the FTP root, and the folder of the seeded patient path (scanned_file_path), each holding PatientDocs/
-    mkdir -p "$RUN/ftp/Archive/PatientDocs" src/Documents/Temp src/App_Data
+    mkdir -p "$RUN/ftp/Archive/PatientDocs" src/Documents/Temp
     /usr/bin/python3 stubs/ftp_standin.py "$RUN/ftp" 2121 emrftp emrftp >"$RUN/ftp.log" 2>&1 &
     echo $! >"$RUN/ftp.pid"
     fastcgi-mono-server4 /applications=/:"$ROOT/src/" /socket=tcp:127.0.0.1:9085 >"$RUN/mono.log" 2>&1 &
