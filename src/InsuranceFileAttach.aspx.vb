@@ -130,7 +130,7 @@ Public Class EMR_InsuranceFileAttach
             Me.DivRightCloseButton.Visible = False
         End If
         If IsPostBack Then
-            RunScript("SetColor('" & hidliId.Value & "');", False)
+            RunScript("SetColor('" & HttpUtility.JavaScriptStringEncode(hidliId.Value) & "');", False)
         End If
 
     End Sub
@@ -329,15 +329,17 @@ Public Class EMR_InsuranceFileAttach
                     sFileNameExt(1) = sFile.Substring(extIndex + 1)
                 End If
 
-                Dim sUploadFileName As String = sFileNameExt(0) & "_" & DateTime.Now.ToString("ddMMyyyyhhmmss")
+                Dim sUploadFileName As String = sFileNameExt(0) & "_" & DateTime.Now.ToString("ddMMyyyyHHmmss")
                 If sFileNameExt.Length > 1 Then
                     sUploadFileName += "." & sFileNameExt(1)
                 End If
                 FileUpload1.SaveAs(sFilePath + sUploadFileName)
+                Try
+                    UploadFile(sFilePath & sUploadFileName, sFolder & "/" & folderName & "/" & Uri.EscapeDataString(sUploadFileName), sFTPUSERNAme, sFTPPWD)
+                Finally
+                    File.Delete(sFilePath & sUploadFileName)
+                End Try
                 objPhyFileBll.SaveInsDocDetl(Request("PT_NO"), Request("OPIP"), sUploadFileName, Request("DOCODE"), Request("VisitNo"), Request("IpNo"))
-
-                UploadFile(sFilePath & sUploadFileName, sFolder & "/" & folderName & "/" & sUploadFileName, sFTPUSERNAme, sFTPPWD)
-                File.Delete(sFilePath & sUploadFileName)
 
                 objPatientFileDto.IpNo = Request("IPNO")
                 objPatientFileDto.DocCode = Request("DOCODE")
@@ -386,19 +388,19 @@ Public Class EMR_InsuranceFileAttach
             response_Reject.Close()
         Catch err As WebException
             Dim response_Reject As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
-            response_Reject.Close()
+            response_Reject?.Close()
 
-            If (response_Reject.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable) Then
+            If (response_Reject?.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable) Then
                 If InStr(response_Reject.StatusDescription, "The system cannot find the path specified") > 0 Then
 
-                    If FolderCreate(patientfolder, userName, pass, ftpPath, patientfolder) Then
+                    If folder_name <> patientfolder AndAlso FolderCreate(patientfolder, userName, pass, ftpPath, patientfolder) Then
                         If FolderCreate(folder_name, userName, pass, ftpPath, patientfolder) Then
 
                             Return True
                         End If
                     Else
 
-                        Return True
+                        Return False
                     End If
 
                 Else
@@ -407,10 +409,11 @@ Public Class EMR_InsuranceFileAttach
                 End If
 
             End If
-            response_Reject.Close()
+            response_Reject?.Close()
 
             Dim gn As New GenFunction
             gn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , " & "Exception: " & err.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, err, "", "")
+            Return False
         End Try
         Return True
 
@@ -438,12 +441,14 @@ Public Class EMR_InsuranceFileAttach
             'Notify the server about the size of the uploaded file
             request_upload.ContentLength = fileContents.Length
 
-            Dim requestStream As Stream = request_upload.GetRequestStream()
-            'Write the file contents to the request stream
-            requestStream.Write(fileContents, 0, fileContents.Length)
-            requestStream.Close()
+            Using requestStream As Stream = request_upload.GetRequestStream()
+                'Write the file contents to the request stream
+                requestStream.Write(fileContents, 0, fileContents.Length)
+                requestStream.Close()
+            End Using
             'Get the FtpWebResponse object
             Dim response As FtpWebResponse = DirectCast(request_upload.GetResponse(), FtpWebResponse)
+            response.Close()
 
             Return True
 

@@ -4,6 +4,8 @@ Public Class Browser
     Public ReadOnly Client As HttpClient
     Public ReadOnly Url As String
     Public Html As String
+    'Hidden fields that the page's script sets, such as hidliId, posted with each post back.
+    Public ReadOnly Fields As New Dictionary(Of String, String)
 
     Public Sub New(ByVal query As String)
         Client = New HttpClient(New HttpClientHandler With {.CookieContainer = New System.Net.CookieContainer()})
@@ -18,6 +20,9 @@ Public Class Browser
             If field.Groups(1).Value <> "__EVENTTARGET" Then form.Add(New StringContent(field.Groups(2).Value), field.Groups(1).Value)
         Next
         form.Add(New StringContent(target), "__EVENTTARGET")
+        For Each field As KeyValuePair(Of String, String) In Fields
+            form.Add(New StringContent(field.Value), field.Key)
+        Next
         form.Add(New StringContent(If(documentDate, DateTime.Now.ToString("dd/MM/yyyy"))), "txtDocumentDate")
         If fileName IsNot Nothing Then form.Add(New ByteArrayContent(content), "FileUpload1", fileName)
         Html = Client.PostAsync(Site & Url, form).Result.Content.ReadAsStringAsync().Result

@@ -73,7 +73,9 @@ Public Class InsuranceFileAttachTests
     Public Sub Cancel_HidesTheAttachFormAndShowsPrintAndRows()
         Dim b As New Browser("PT_NO=P1")
         b.PostBack("btnNewDoc")
+        b.Fields("hidliId") = "Doctor's notes"
         b.PostBack("btCancel")
+        Assert.Contains("SetColor('Doctor\u0027s notes');", b.Html)
         Assert.DoesNotContain("id=""FileUpload1""", b.Html)
         Assert.Contains("id=""divprint""", b.Html)
         Assert.Contains("id=""ddlnRows""", b.Html)
@@ -104,8 +106,10 @@ Public Class InsuranceFileAttachTests
         Assert.DoesNotContain("id=""FileUpload1""", b.Html)
 
         b.PostBack("btnNewDoc")
-        b.PostBack("btAdd", "second.pdf", Pdf)
+        b.PostBack("btAdd", "claim #2.pdf", Pdf)
         Assert.Equal(2, ClaimForms("", ptNo).Length)
+        Dim second As String = Scalar("SELECT file_name FROM ins_doc_detl WHERE pt_no = @p0 AND file_name <> @p1", ptNo, name)
+        Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(stored), second)))
     End Sub
 
     <Fact>
@@ -118,15 +122,22 @@ Public Class InsuranceFileAttachTests
         Assert.Single(ClaimForms("Archive", ptNo))
     End Sub
 
-    <Fact>
-    Public Sub Attach_WhenTheFtpServerFails_SaysSoAndLogsIt()
+    'A server that is not there, a top folder that is not there, and a file that stands where the claim form folder goes.
+    <Theory>
+    <InlineData("ftp://localhost:2", "FolderCreate")>
+    <InlineData("ftp://localhost:2121/Missing", Nothing)>
+    <InlineData("ftp://localhost:2121/Taken", "UploadFile")>
+    Public Sub Attach_WhenTheFtpServerFails_SaysSoAndRecordsNothing(ByVal ftpPath As String, ByVal loggedBy As String)
         Dim ptNo As String = NewPatient()
-        Dim pathId As Integer = Scalar("INSERT INTO scanned_file_path (sfc_ftppath, sfc_ftppathusname, sfc_ftppathpwd) VALUES ('ftp://localhost:2', 'emrftp', 'emrftp') RETURNING sfn_pathid")
+        Dim pathId As Integer = Scalar("INSERT INTO scanned_file_path (sfc_ftppath, sfc_ftppathusname, sfc_ftppathpwd) VALUES (@p0, 'emrftp', 'emrftp') RETURNING sfn_pathid", ftpPath)
         Scalar("INSERT INTO patient_file_path (pt_no, sfn_pathid) VALUES (@p0, @p1)", ptNo, pathId)
+        Directory.CreateDirectory(Path.Combine(Root, "run", "ftp", "Taken", "PatientDocs", ptNo))
+        File.WriteAllText(Path.Combine(Root, "run", "ftp", "Taken", "PatientDocs", ptNo, "CLAIMFORM"), "")
         Dim b As New Browser("PT_NO=" & ptNo)
         b.PostBack("btnNewDoc")
         Assert.Contains("File Cannot be Uploaded.", b.PostBack("btAdd", "claim.pdf", Pdf))
-        Assert.Contains("Method : UploadFile , Exception: ", File.ReadAllText(Path.Combine(Root, "src", "App_Data", "ErrorLog.txt")))
+        Assert.Equal(0L, Scalar("SELECT count(*) FROM ins_doc_detl WHERE pt_no = @p0", ptNo))
+        If loggedBy IsNot Nothing Then Assert.Contains("Method : " & loggedBy & " , Exception: ", File.ReadAllText(Path.Combine(Root, "src", "App_Data", "ErrorLog.txt")))
     End Sub
 
     <Theory>
