@@ -42,7 +42,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Sub __BuildControl__control2(ByVal ctrl As Control)
+        Private Sub __BuildTemplateupdateProgress1(ByVal ctrl As Control)
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    <div class=""divLoadStatus"" style=""top: 40px"">" & vbCrLf & "                        Working...Please Wait..." & vbCrLf & "                    </div>" & vbCrLf & "                "))
         End Sub
@@ -52,7 +52,7 @@ Namespace ASP
             Dim result As UpdateProgress
             Dim control As UpdateProgress = New UpdateProgress()
             updateProgress1 = control
-            control.ProgressTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control2))
+            control.ProgressTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildTemplateupdateProgress1))
             control.ID = "updateProgress1"
             result = control
             Return result
@@ -99,7 +99,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Sub __BuildControl__control3(ByVal ctrl As Control)
+        Private Sub __BuildTemplateUpdatePanel1(ByVal ctrl As Control)
             Dim categoryList As HtmlGenericControl
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    "))
@@ -113,7 +113,7 @@ Namespace ASP
             Dim result As UpdatePanel
             Dim control As UpdatePanel = New UpdatePanel()
             UpdatePanel1 = control
-            control.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control3))
+            control.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildTemplateUpdatePanel1))
             control.ID = "UpdatePanel1"
             result = control
             Return result
@@ -380,7 +380,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Sub __BuildControl__control4(ByVal ctrl As Control)
+        Private Sub __BuildTemplateUpdatePanel2(ByVal ctrl As Control)
             Dim attachDiv As HtmlGenericControl
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                                    "))
@@ -390,7 +390,7 @@ Namespace ASP
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control6() As AsyncPostBackTrigger
+        Private Function __BuildTriggerbtFolderload() As AsyncPostBackTrigger
             Dim result As AsyncPostBackTrigger
             Dim trigger As AsyncPostBackTrigger = New AsyncPostBackTrigger()
             trigger.ControlID = "btFolderload"
@@ -400,7 +400,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control7() As AsyncPostBackTrigger
+        Private Function __BuildTriggerbtnNewDoc() As AsyncPostBackTrigger
             Dim result As AsyncPostBackTrigger
             Dim trigger As AsyncPostBackTrigger = New AsyncPostBackTrigger()
             trigger.ControlID = "btnNewDoc"
@@ -410,7 +410,7 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Function __BuildControl__control8() As PostBackTrigger
+        Private Function __BuildTriggerbtAdd() As PostBackTrigger
             Dim result As PostBackTrigger
             Dim trigger As PostBackTrigger = New PostBackTrigger()
             trigger.ControlID = "btAdd"
@@ -419,12 +419,12 @@ Namespace ASP
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
-        Private Sub __BuildControl__control5(ByVal ctrl As UpdatePanelTriggerCollection)
-            Dim folderLoadTrigger As AsyncPostBackTrigger = __BuildControl__control6()
+        Private Sub __BuildTriggersUpdatePanel2(ByVal ctrl As UpdatePanelTriggerCollection)
+            Dim folderLoadTrigger As AsyncPostBackTrigger = __BuildTriggerbtFolderload()
             ctrl.Add(folderLoadTrigger)
-            Dim newDocTrigger As AsyncPostBackTrigger = __BuildControl__control7()
+            Dim newDocTrigger As AsyncPostBackTrigger = __BuildTriggerbtnNewDoc()
             ctrl.Add(newDocTrigger)
-            Dim addTrigger As PostBackTrigger = __BuildControl__control8()
+            Dim addTrigger As PostBackTrigger = __BuildTriggerbtAdd()
             ctrl.Add(addTrigger)
         End Sub
 
@@ -433,9 +433,9 @@ Namespace ASP
             Dim result As UpdatePanel
             Dim control As UpdatePanel = New UpdatePanel()
             UpdatePanel2 = control
-            control.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control4))
+            control.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildTemplateUpdatePanel2))
             control.ID = "UpdatePanel2"
-            __BuildControl__control5(control.Triggers)
+            __BuildTriggersUpdatePanel2(control.Triggers)
             result = control
             Return result
         End Function
@@ -547,10 +547,10 @@ Namespace ASP
             Dim form As HtmlForm = __BuildControlform1()
             Dim parser As IParserAccessor = ctrl
             parser.AddParsedSubObject(form)
-            ctrl.SetRenderMethodDelegate(New RenderMethod(AddressOf __Render__control1))
+            ctrl.SetRenderMethodDelegate(New RenderMethod(AddressOf __RenderPage))
         End Sub
 
-        Private Sub __Render__control1(ByVal writer As HtmlTextWriter, ByVal parameterContainer As Control)
+        Private Sub __RenderPage(ByVal writer As HtmlTextWriter, ByVal parameterContainer As Control)
             Me.WriteUTF8ResourceString(writer, 7341, 1738, True)
             writer.Write(HttpUtility.JavaScriptStringEncode(Request("Page")))
             Me.WriteUTF8ResourceString(writer, 9079, 2713, True)
