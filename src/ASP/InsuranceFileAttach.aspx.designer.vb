@@ -26,8 +26,7 @@ Namespace ASP
 
         Protected Overrides ReadOnly Property SupportAutoEvents As Boolean
             Get
-                Dim result As Boolean = False
-                Return result
+                Return False
             End Get
         End Property
 
@@ -222,9 +221,7 @@ Namespace ASP
             FileUpload1 = control
             control.ApplyStyleSheetSkin(Me)
             control.ID = "FileUpload1"
-            Dim upload As FileUpload = control
-            Dim uploadWidth As Unit = New Unit(70.0R, UnitType.Percentage)
-            upload.Width = uploadWidth
+            control.Width = New Unit(70.0R, UnitType.Percentage)
             control.CssClass = "Mandatory"
             result = control
             Return result
@@ -615,8 +612,7 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Public Overrides Function GetTypeHashCode() As Integer
-            Dim hashCode As Integer = 590745374
-            Return hashCode
+            Return 590745374
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
