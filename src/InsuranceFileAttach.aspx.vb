@@ -377,21 +377,21 @@ Public Class EMR_InsuranceFileAttach
     End Function
     Private Function FolderCreate(ByVal folder_name As String, ByVal userName As String, ByVal pass As String, ByVal ftpPath As String, ByVal patientfolder As String) As Boolean
         Try
-            Dim request_Reject As FtpWebRequest = DirectCast(WebRequest.Create(ftpPath & "/" & folder_name), FtpWebRequest)
+            Dim request_Folder As FtpWebRequest = DirectCast(WebRequest.Create(ftpPath & "/" & folder_name), FtpWebRequest)
             'add credentials to the request for FTP
-            request_Reject.Credentials = New NetworkCredential(userName, pass)
+            request_Folder.Credentials = New NetworkCredential(userName, pass)
             'specify the method we are going to use
-            request_Reject.Method = System.Net.WebRequestMethods.Ftp.MakeDirectory
-            request_Reject.KeepAlive = False
+            request_Folder.Method = System.Net.WebRequestMethods.Ftp.MakeDirectory
+            request_Folder.KeepAlive = False
             'make response object
-            Dim response_Reject As FtpWebResponse = DirectCast(request_Reject.GetResponse(), FtpWebResponse)
-            response_Reject.Close()
+            Dim response_Folder As FtpWebResponse = DirectCast(request_Folder.GetResponse(), FtpWebResponse)
+            response_Folder.Close()
         Catch err As WebException
-            Dim response_Reject As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
-            response_Reject?.Close()
+            Dim response_Folder As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
+            response_Folder?.Close()
 
-            If (response_Reject?.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable) Then
-                If InStr(response_Reject.StatusDescription, "The system cannot find the path specified") > 0 Then
+            If (response_Folder?.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable) Then
+                If InStr(response_Folder.StatusDescription, "The system cannot find the path specified") > 0 Then
 
                     If folder_name <> patientfolder AndAlso FolderCreate(patientfolder, userName, pass, ftpPath, patientfolder) Then
                         If FolderCreate(folder_name, userName, pass, ftpPath, patientfolder) Then
@@ -409,7 +409,7 @@ Public Class EMR_InsuranceFileAttach
                 End If
 
             End If
-            response_Reject?.Close()
+            response_Folder?.Close()
 
             Dim gn As New GenFunction
             gn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , " & "Exception: " & err.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, err, "", "")
@@ -462,20 +462,20 @@ Public Class EMR_InsuranceFileAttach
 
     Private Function FolderExists(ByVal folder_name As String, ByVal userName As String, ByVal pass As String, ByVal ftpPath As String) As Boolean
         Try
-            Dim request_Reject As FtpWebRequest = DirectCast(WebRequest.Create(ftpPath & "/" & folder_name), FtpWebRequest)
+            Dim request_Folder As FtpWebRequest = DirectCast(WebRequest.Create(ftpPath & "/" & folder_name), FtpWebRequest)
             'add credentials to the request for FTP
-            request_Reject.Credentials = New NetworkCredential(userName, pass)
+            request_Folder.Credentials = New NetworkCredential(userName, pass)
             'specify the method we are going to use
-            request_Reject.Method = System.Net.WebRequestMethods.Ftp.ListDirectory
-            request_Reject.KeepAlive = False
+            request_Folder.Method = System.Net.WebRequestMethods.Ftp.ListDirectory
+            request_Folder.KeepAlive = False
             'make response object
-            Using response_Reject As FtpWebResponse = DirectCast(request_Reject.GetResponse(), FtpWebResponse)
+            Using response_Folder As FtpWebResponse = DirectCast(request_Folder.GetResponse(), FtpWebResponse)
 
 
             End Using
             'If no exceptions thrown then return true
         Catch err As WebException
-            Dim response_Reject As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
+            Dim response_Folder As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
             Return False
         End Try
         Return True
@@ -484,7 +484,7 @@ Public Class EMR_InsuranceFileAttach
     Private Function FolderExistsNEW(ByVal folder_name As String, ByVal userName As String, ByVal pass As String, ByVal ftpPath As String) As Boolean
         Try
         Catch err As WebException
-            Dim response_Reject As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
+            Dim response_Folder As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
             Return False
         End Try
         Return True
