@@ -45,12 +45,10 @@ Public Class EMR_InsuranceFileAttach
         If Not IsPostBack Then
             Dim gn As New GenFunction
             Dim appsetBLL As New Cylaza.Mediware.CAS.Domain.AppsettingsBLL()
-            Dim Dis_BLL As New DischargeSummaryBLL()
             gn.CheckSession()
 
             Dim objPhyFilBll As New PhyFileBLL()
             Dim dtPhySLno As New DataTable
-            Dim stbPhySLnos As New StringBuilder
             If Request("Type") = "Report" Then
                 dtPhySLno = objPhyFilBll.GetPhyFileCategory("Y", Request("PT_NO"), 0, True, True, "")
                 RunScript("$('#divNewDoc').hide();$('.TitleDisplay').html('Procedure Results'); $('#tblFileList_filter').addClass('ClsReport');", True)
@@ -145,12 +143,11 @@ Public Class EMR_InsuranceFileAttach
         If addScriptTag Then
             Script = "$(document).ready(function() {   " & Script & "});"
         End If
-        ScriptManager.RegisterClientScriptBlock(Me, Me.GetType, DateTime.Now.ToString("yyyyMMddHHmmss") & CType(Rnd(1500), String), Script, True)
+        ScriptManager.RegisterClientScriptBlock(Me, Me.GetType, DateTime.Now.ToString("yyyyMMddHHmmss") & Rnd(1500), Script, True)
 
     End Sub
 
     Protected Sub btFolderload_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btFolderload.ServerClick
-        Dim objPhyFileBll As New PhyFileBLL()
         divAttach.Visible = False
 
 
@@ -284,12 +281,7 @@ Public Class EMR_InsuranceFileAttach
         Dim PatientFileBLL As New PatientFileBLL()
         Dim objPatientFileDto As New Cylaza.Mediware.CAS.Core.PatientFileDto()
         Dim cf As New ClassDbFunctions
-        Dim DisSumryBLL As New DischargeSummaryBLL()
-        Dim Dis_BLL As New DischargeDiagnosisBLL()
-        Dim dtPatientresult As New DataTable
-        Dim dtDischargesummary As New DataTable
         Dim gn As New GenFunction
-        Dim dt As New DataTable
 
         Dim objPhyFileBll As New PhyFileBLL()
         Try
@@ -453,7 +445,6 @@ Public Class EMR_InsuranceFileAttach
             Return True
 
         Catch err As WebException
-            Dim response As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
             Dim gn As New GenFunction
             gn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , " & "Exception: " & err.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, err, "", "")
             Throw
@@ -475,7 +466,6 @@ Public Class EMR_InsuranceFileAttach
             End Using
             'If no exceptions thrown then return true
         Catch err As WebException
-            Dim response_Folder As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
             Return False
         End Try
         Return True
@@ -484,7 +474,6 @@ Public Class EMR_InsuranceFileAttach
     Private Function FolderExistsNEW(ByVal folder_name As String, ByVal userName As String, ByVal pass As String, ByVal ftpPath As String) As Boolean
         Try
         Catch err As WebException
-            Dim response_Folder As FtpWebResponse = DirectCast(err.Response, FtpWebResponse)
             Return False
         End Try
         Return True

@@ -1,6 +1,0 @@
-Namespace Cylaza.Mediware.CAS.Domain
-
-    Public Class DischargeDiagnosisBLL
-    End Class
-
-End Namespace
