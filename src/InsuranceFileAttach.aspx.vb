@@ -3,7 +3,6 @@ Imports System.Net.FtpWebRequest
 Imports System.IO
 Imports Cylaza.Mediware.CAS.Domain
 Imports System.Linq
-Imports System.Text
 Imports System.Configuration
 
 Public Class EMR_InsuranceFileAttach
